@@ -206,10 +206,10 @@ Partial Public Class frmWinGView
                 ' IOException gives no message.
                 For Each strFullPath In curFiles
                     ' イメージリストにファイルパスを指定する
-                    ilstGView.Images.Add(Image.FromFile(strFullPath))
+                    ilstGView.Images.Add(Image.FromFile(Path.GetFullPath(strFullPath)))
 
                     ' ファイル名をセット
-                    strFileName = strFullPath.Substring(strFullPath.LastIndexOf("\") + 1)
+                    strFileName = Path.GetFileName(strFullPath)
 
                     ' Itemの追加、キーにファイル名を、インデックスにファイルパスを指定する
                     lvwGView.Items.Add(strFileName, ilstGView.Images.Count - 1)
@@ -294,7 +294,7 @@ Partial Public Class frmWinGView
         ' 表示するファイルのフルパスを設定
         strFilePath = tvwFolder.SelectedNode.FullPath & "\" & lvwGView.FocusedItem.Text
         ' イメージを表示
-        picGView.Image = Image.FromFile(strFilePath)
+        picGView.Image = Image.FromFile(Path.GetFullPath(strFilePath))
     End Sub
 
 #End Region
