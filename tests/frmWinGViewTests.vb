@@ -52,7 +52,7 @@ Public Class frmWinGViewTests
         Assert.Equal(strDrives.Length, frmView.tvwFolder.Nodes.Count)
         ' Monoでは"/"だけで、その名前は空になる
         Assert.Equal(strDrives(0).Substring(0, strDrives(0).Length - 1), frmView.tvwFolder.Nodes(0).Text)
-        Assert.Equal({""}, frmView.tvwFolder.Nodes(0).Nodes.Cast(Of TreeNode)().Select(Function(curNode) curNode.Text))
+        Assert.Equal({":0"}, funChildNames(frmView.tvwFolder.Nodes(0)))
     End Sub
 
     <Fact>
