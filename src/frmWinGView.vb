@@ -293,8 +293,12 @@ Partial Public Class frmWinGView
 
         ' 表示するファイルのフルパスを設定
         strFilePath = tvwFolder.SelectedNode.FullPath & "\" & lvwGView.FocusedItem.Text
-        ' イメージを表示
-        picGView.Image = Image.FromFile(Path.GetFullPath(strFilePath))
+        Try
+            ' イメージを表示
+            picGView.Image = Image.FromFile(Path.GetFullPath(strFilePath))
+        Catch objError As System.Exception
+            MessageBox.Show(objError.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+        End Try
     End Sub
 
 #End Region
