@@ -39,7 +39,7 @@ Partial Public Class frmWinGView
             ' "C:\Windows".
             For Each strDrivesName In Directory.GetLogicalDrives()
                 ' ドライブ名の取得
-                strNodeName = strDrivesName.Substring(0, CInt(strDrivesName.Length) - 1)
+                strNodeName = strDrivesName.Substring(0, strDrivesName.Length - 1)
 
                 ' Nodeオブジェクトの生成
                 curNode = New TreeNode
