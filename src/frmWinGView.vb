@@ -76,13 +76,13 @@ Partial Public Class frmWinGView
     ' 機能          : Treeノード追加処理
     '
     ' パラメータ    : ↓  v_strPath (String)
-    '                 ↓  va_Node   (TreeNode)
-    '                 ↓  vblnFolder   (Boolean)
+    '                 ↓  v_curNode (TreeNode)
+    '                 ↓  v_blnFolder (Boolean)
     '
     '**********************************************************
     Private Sub subSetNewNode(ByVal v_strPath As String, _
-                    ByVal va_Node As TreeNode, _
-                    ByVal vblnFolder As Boolean)
+                    ByVal v_curNode As TreeNode, _
+                    ByVal v_blnFolder As Boolean)
         'Folderオブジェクト
         Dim curChildFolder As DirectoryInfo
         'Folderオブジェクト
@@ -96,15 +96,15 @@ Partial Public Class frmWinGView
                 ' Children are read from disk only while the node has none or just the "" dummy,
                 ' so later expansions reuse the first listing and do not pick up folders created
                 ' since.
-                If vblnFolder = True Then
+                If v_blnFolder = True Then
                     ' Nodeに子Nodeがひとつも存在ない場合か
                     ' 子Nodeがダミーの場合に子Nodeを生成する
-                    If va_Node.GetNodeCount(False) = 0 _
-                        OrElse (va_Node.GetNodeCount(False) = 1 _
-                        And va_Node.Nodes(0).Text = "") Then
+                    If v_curNode.GetNodeCount(False) = 0 _
+                        OrElse (v_curNode.GetNodeCount(False) = 1 _
+                        And v_curNode.Nodes(0).Text = "") Then
 
                         ' 子Nodeの再作成
-                        va_Node.Nodes.Clear()
+                        v_curNode.Nodes.Clear()
                         ' The dummy is cleared first, then each real subfolder becomes a child
                         ' that gets its own dummy, so only one level is read per expansion.
                         For Each curChildFolder In curFolder.GetDirectories()
@@ -127,7 +127,7 @@ Partial Public Class frmWinGView
                             End Try
 
                             ' Treeへの登録
-                            va_Node.Nodes.Add(curNode)
+                            v_curNode.Nodes.Add(curNode)
 
                             ' Nodeオブジェクトの開放
                             curNode = Nothing
@@ -137,19 +137,19 @@ Partial Public Class frmWinGView
                     ' 子Folderが存在するか
                     If curFolder.GetDirectories().Length > 0 Then
                         ' ダミーNodeを追加(隠し)
-                        va_Node.Nodes.Add("")
+                        v_curNode.Nodes.Add("")
                     End If
                 End If
             Catch objError As System.IO.IOException
                 ' Messages appear only when the user expands a node; checks made while the form
                 ' loads stay silent.
-                If vblnFolder = True Then
+                If v_blnFolder = True Then
                     '  IOエラー時はメッセージを出力
                     MessageBox.Show(objError.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 End If
                 ' so, do nothing
             Catch objError As UnauthorizedAccessException
-                If vblnFolder = True Then
+                If v_blnFolder = True Then
                     '  ドライブやファイルIOアクセスエラー時はメッセージを出力
                     MessageBox.Show(objError.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 End If
