@@ -41,8 +41,8 @@ Public Class frmWinGViewTests
         Return frmView.lvwGView.Items.Cast(Of ListViewItem)().Select(Function(curItem) curItem.Text).ToArray()
     End Function
 
-    Private Shared Function funChildNames(ByVal v_Node As TreeNode) As String()
-        Return v_Node.Nodes.Cast(Of TreeNode)().Select(Function(curNode) curNode.Text & ":" & curNode.Nodes.Count).OrderBy(Function(strName) strName).ToArray()
+    Private Shared Function funChildNames(ByVal v_curNode As TreeNode) As String()
+        Return v_curNode.Nodes.Cast(Of TreeNode)().Select(Function(curNode) curNode.Text & ":" & curNode.Nodes.Count).OrderBy(Function(strName) strName).ToArray()
     End Function
 
     <Fact>
